@@ -4,6 +4,7 @@ Partial Public Class Fmain
     Inherits System.Windows.Forms.Form
 
     Private mdir As String
+    Private EXITCODE As Boolean
     Private EXITCODE2 As Boolean
     Private TColor As String
 
@@ -453,4 +454,12 @@ Partial Public Class Fmain
         Public x As Integer
         Public y As Integer
     End Structure
+    ''' <summary>
+    ''' Fills the point with the cursor's screen position, as user32's GetCursorPos does on Windows.
+    ''' </summary>
+    Private Function GetCursorPos(ByRef lpPoint As POINTAPI) As Integer
+        lpPoint.x = Cursor.Position.X
+        lpPoint.y = Cursor.Position.Y
+        Return 1
+    End Function
 End Class

@@ -24,9 +24,9 @@ Module Module1
     Private Request2 As System.Net.HttpWebRequest
     Private Response2 As System.Net.HttpWebResponse
     Public tCount As Long
-    Function RNAME(ByVal filename As String) As Boolean
+    Function RNAME(ByVal filename As String, Optional ByVal Tagged As Boolean = False) As Boolean
         On Error Resume Next
-        If (Fmain.C4.Checked = True) And (Fmain.C12.Checked = True) Then
+        If (Fmain.C4.Checked = True) And (Fmain.C12.Checked = True Or Tagged = True) Then
             If GetFileExtension(filename, True) <> ".mp3" Or GetFileExtension(filename, True) <> ".wma" Then
                 Dim tfile As TagLib.File = TagLib.File.Create(filename)
                 Dim tgenes() As String = tfile.Tag.Genres
@@ -129,7 +129,7 @@ ErrorHandler:   ' Error-handling routine.
         Dim tFile2 As String
         For i As Integer = 1 To Len(filename)
             tFile2 = Right(filename, i)
-            If Left(tFile2, 1) = "\" Then
+            If Left(tFile2, 1) = Path.DirectorySeparatorChar Then
                 tfile = Mid(tFile2, 2)
                 Exit For
             End If
@@ -142,7 +142,7 @@ ErrorHandler:   ' Error-handling routine.
         End If
         Dim tfilepath As String = filename
         For i As Integer = 1 To Len(filename)
-            If Mid(filename, Len(filename) - i, 1) = "\" Then
+            If Mid(filename, Len(filename) - i, 1) = Path.DirectorySeparatorChar Then
                 tfilepath = Mid(filename, 1, Len(filename) - (i + 1))
                 Exit For
             End If
@@ -154,7 +154,7 @@ ErrorHandler:   ' Error-handling routine.
     Function GetAppPath() As String
         Dim direc As String = System.Reflection.Assembly.GetExecutingAssembly.Location
         Dim z As Integer = direc.Length - 1
-        Do Until direc.Substring(z, 1) = "\"
+        Do Until direc.Substring(z, 1) = Path.DirectorySeparatorChar
             z = z - 1
         Loop
         direc = direc.Substring(0, z)
@@ -190,6 +190,54 @@ ErrorHandler:   ' Error-handling routine.
         g.Save()
         Return outputImage
     End Function
+    Function GetAlbum(ByVal filename As String, ByVal mCnt As Integer) As Boolean
+        On Error Resume Next
+        If Fmain.C1.Checked = True Then
+            My.Computer.FileSystem.CopyFile(filename, GetFilePath(filename) & "\Backup\" & GetFileName(filename), True)
+        End If
+        Dim tfile As TagLib.File = TagLib.File.Create(filename)
+        If tfile Is Nothing Then Exit Function
+        If Fmain.C5.Checked = True Then
+            tfile.RemoveTags(TagLib.TagTypes.AllTags)
+            tfile.Save()
+            tfile = TagLib.File.Create(filename)
+        End If
+        If Fmain.CTitle.Checked = True Then tfile.Tag.Title = mtitle(mCnt)
+        If Fmain.CArtist.Checked = True Then tfile.Tag.Artists = New String() {martist(mCnt)}
+        If Fmain.CAlbum.Checked = True Then tfile.Tag.Album = mAlbum(mCnt)
+        If Fmain.CTrackNum.Checked = True Then
+            If Fmain.C7.Checked = True Then tfile.Tag.Track = mTnum + 1 Else tfile.Tag.Track = Val(mTrackNum(mCnt))
+        End If
+        If Fmain.CGen.Checked = True Then tfile.Tag.Genres = New String() {mgen(mCnt)}
+        If Fmain.CYear.Checked = True Then tfile.Tag.Year = Val(Left(msaledate(mCnt), 4))
+        If Fmain.CLyrics.Checked = True Then tfile.Tag.Lyrics = mLyrics(mCnt)
+        Dim mPics As New List(Of TagLib.IPicture)
+        Dim mPic As TagLib.Picture
+        If Fmain.CAlbumArt.Checked = True Then
+            GetAlbum3(filename, mCnt)
+            If My.Computer.FileSystem.FileExists(GetAppPath() & "\AlbumTemp.jpg") = True Then
+                mPic = New TagLib.Picture(GetAppPath() & "\AlbumTemp.jpg") : mPic.Type = TagLib.PictureType.FrontCover : mPics.Add(mPic)
+                Kill(GetAppPath() & "\AlbumTemp.jpg")
+            End If
+        End If
+        If Fmain.CArtistImage.Checked = True Then
+            ' The album page lists the addresses of the artists' photos.
+            Dim tArt() As String = Split(OpenURL4("http://newlyrics.gomtv.com/music/albuminfo.php?albumid=" & GetAText2(mimagepath(mCnt), "/", ".jpg")), "http://img.gomtv.com/lyrics/clipimage/artist")
+            For k As Integer = 1 To UBound(tArt)
+                GetAlbum4(filename, k, "http://img.gomtv.com/lyrics/clipimage/artist" & GetSText(tArt(k), """"))
+                If My.Computer.FileSystem.FileExists(GetAppPath() & "\ArtistTemp" & k & ".jpg") = True Then
+                    mPic = New TagLib.Picture(GetAppPath() & "\ArtistTemp" & k & ".jpg") : mPic.Type = TagLib.PictureType.Artist : mPics.Add(mPic)
+                    Kill(GetAppPath() & "\ArtistTemp" & k & ".jpg")
+                End If
+            Next
+        End If
+        If mPics.Count > 0 Then tfile.Tag.Pictures = mPics.ToArray()
+        tfile.Save()
+        tfile.Dispose()
+        tCount = tCount + 1
+        RNAME(filename, True)
+        GetAlbum = True
+    End Function
     Function GetAlbum3(ByVal filename As String, ByVal mCnt As Integer) As Boolean
         On Error Resume Next
         If InStr(1, mimagepath(mCnt), "http://img.gomtv.com/lyrics/clipimage/album") > 0 Then
@@ -211,7 +259,7 @@ ErrorHandler:   ' Error-handling routine.
                                 Dim EncoPars As New System.Drawing.Imaging.EncoderParameters(1)
                                 Dim EncoPar As New System.Drawing.Imaging.EncoderParameter(Enco, Fmain.T1.Value)
                                 EncoPars.Param(0) = EncoPar
-                                re2.Save(GetAppPath() & "\AlbumTemp.jpg", Info, EncoPars)
+                                re2.Save(GetAppPath() & Path.DirectorySeparatorChar & "AlbumTemp.jpg", Info, EncoPars)
                             End Using
 
 
@@ -234,7 +282,7 @@ ErrorHandler:   ' Error-handling routine.
                             Dim EncoPars As New System.Drawing.Imaging.EncoderParameters(1)
                             Dim EncoPar As New System.Drawing.Imaging.EncoderParameter(Enco, Fmain.T1.Value)
                             EncoPars.Param(0) = EncoPar
-                            re2.Save(GetAppPath() & "\AlbumTemp.jpg", Info, EncoPars)
+                            re2.Save(GetAppPath() & Path.DirectorySeparatorChar & "AlbumTemp.jpg", Info, EncoPars)
                         End Using
                     End If
                 End If
@@ -309,7 +357,7 @@ ErrorHandler:   ' Error-handling routine.
                                 Dim EncoPars As New System.Drawing.Imaging.EncoderParameters(1)
                                 Dim EncoPar As New System.Drawing.Imaging.EncoderParameter(Enco, Fmain.T1.Value)
                                 EncoPars.Param(0) = EncoPar
-                                re2.Save(GetAppPath() & "\ArtistTemp" & mCnt & ".jpg", Info, EncoPars)
+                                re2.Save(GetAppPath() & Path.DirectorySeparatorChar & "ArtistTemp" & mCnt & ".jpg", Info, EncoPars)
                             End Using
                         End If
                         Exit Function
@@ -330,7 +378,7 @@ ErrorHandler:   ' Error-handling routine.
                             Dim EncoPars As New System.Drawing.Imaging.EncoderParameters(1)
                             Dim EncoPar As New System.Drawing.Imaging.EncoderParameter(Enco, Fmain.T1.Value)
                             EncoPars.Param(0) = EncoPar
-                            re2.Save(GetAppPath() & "\ArtistTemp" & mCnt & ".jpg", Info, EncoPars)
+                            re2.Save(GetAppPath() & Path.DirectorySeparatorChar & "ArtistTemp" & mCnt & ".jpg", Info, EncoPars)
                         End Using
                     End If
                 End If
