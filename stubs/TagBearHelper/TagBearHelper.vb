@@ -9,7 +9,8 @@ Imports System.Text
 
 Module TagBearHelper
     Sub Main(ByVal args() As String)
-        Dim dir As String = AppDomain.CurrentDomain.BaseDirectory
+        ' TagBear starts it by a path that has "\" before its name, which Mono doesn't take for a separator.
+        Dim dir As String = Path.GetDirectoryName(Replace(Reflection.Assembly.GetExecutingAssembly().Location, "\", Path.DirectorySeparatorChar)) & Path.DirectorySeparatorChar
         Dim ini As New StringBuilder("[TagBear]" & vbCrLf)
         Try
             Using tfile As TagLib.File = TagLib.File.Create(args(0))
