@@ -37,7 +37,7 @@ Public Module Harness
     Private Sub Start()
         Dim port As Integer = FreePort()
         Service = Process.Start(New ProcessStartInfo("mono", """" & AppDir & "TagService.exe"" """ & AppDir & "catalog.txt"" " & port) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() Service.Kill()
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() Service.Kill()
         Service.StandardOutput.ReadLine()
         Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & port)
         Dim ready As New ManualResetEvent(False)
