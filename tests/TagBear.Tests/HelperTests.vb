@@ -44,13 +44,18 @@ Public Class HelperTests
     End Sub
 
     <Fact>
-    Public Sub WmaSearchesWithItsTags()
+    Public Sub WmaSearchesWithItsTagsAndTakesTheMatch()
         Dim file As String = Wma(NewDir(), "a.wma")
         Tag(file, "바람의 길", "김하늘", "여행")
         OnUI(Sub()
                  GetAlbum2(file)
                  Assert.Equal(1, mnum)
                  Assert.Equal({"바람의 길", "포크", "5"}, {mtitle(1), mgen(1), mTrackNum(1)})
+                 GetAlbum(file, 1)
              End Sub)
+        Using t As TagLib.File = Read(file)
+            Assert.Equal({"포크", "2015", "5"}, {t.Tag.FirstGenre, CStr(t.Tag.Year), CStr(t.Tag.Track)})
+            Assert.Equal(TagLib.PictureType.FrontCover, t.Tag.Pictures(0).Type)
+        End Using
     End Sub
 End Class
