@@ -57,7 +57,7 @@ Public Class ListTests
 
     <Fact>
     Public Sub PressingStartWhileAddingCancelsTheDrop()
-        For i As Integer = 1 To 300
+        For i As Integer = 1 To 1000
             Flac(Dir, i & ".flac")
         Next
         OnUI(Sub()
@@ -67,7 +67,7 @@ Public Class ListTests
                            End Function)
                  Drop(F.M1, Dir)
                  Assert.Equal("작업이 취소되었습니다.", F.Label1.Text)
-                 Assert.InRange(F.M1.Items.Count, 0, 299)
+                 Assert.InRange(F.M1.Items.Count, 0, 999)
                  Assert.Equal("작업 시작", F.Button3.Text)
                  Assert.False(CBool(GetField("AUSE")))
              End Sub)
