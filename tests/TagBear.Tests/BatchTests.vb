@@ -157,6 +157,7 @@ Public Class BatchTests
     <Fact>
     Public Sub ManualSearchInsideTheRunAppliesOrCloses()
         Dim applied As String = TwoMatches("a.flac"), closed As String = TwoMatches("b.flac")
+        Dim searched As String = Nothing
         OnUI(Sub()
                  F.CB1.SelectedIndex = 0
                  F.M1.Items.AddRange({applied, closed})
@@ -166,7 +167,7 @@ Public Class BatchTests
                              F.Button8.PerformClick()
                              Return True
                          End If
-                         Assert.Equal("a", F.TextBox2.Text)
+                         searched = F.TextBox2.Text
                          F.TextBox2.Text = "Night Train"
                          F.Button7.PerformClick()
                          F.Button9.PerformClick()
@@ -175,6 +176,7 @@ Public Class BatchTests
                  Assert.Equal({applied, "(스킵) " & closed}, Status())
                  Assert.False(F.Frame2.Visible)
              End Sub)
+        Assert.Equal("a", searched)
         Assert.Equal("Night Train", Read(applied).Tag.Title)
         Assert.Equal("봄날", Read(closed).Tag.Title)
     End Sub
