@@ -393,7 +393,7 @@ Partial Public Class Fmain
         Frame2.Visible = False
         ' During a run, closing the search frame counts as a skip and releases the wait loop in
         ' Button3.
-        If KUSE = False Then Frame2.Visible = False Else : Frame2.Visible = False : Frame1.Visible = False : M3.Visible = True : Timer1.Enabled = False : SkipSign = True : OKSign = True : Application.DoEvents()
+        If KUSE = False Then Frame2.Visible = False Else Frame2.Visible = False : Frame1.Visible = False : M3.Visible = True : Timer1.Enabled = False : SkipSign = True : OKSign = True : Application.DoEvents()
     End Sub
 
     ''' <summary>

@@ -197,6 +197,8 @@ Public Class BatchTests
                  Raise(F.M1, "OnDoubleClick", EventArgs.Empty)
                  F.Button8.PerformClick()
                  Assert.False(F.Frame2.Visible)
+                 Assert.False(F.M3.Visible)
+                 Assert.True(F.M1.Visible)
              End Sub)
         Assert.Equal("봄날의 기억", Read(file).Tag.Title)
     End Sub
