@@ -219,6 +219,7 @@ Partial Public Class Fmain
         If My.Computer.FileSystem.FileExists(GetAppPath() & "\taglib-sharp.dll") = False Then
             MsgBox("태그입력에 필요한 파일이 존재하지 않습니다." & vbNewLine & "프로그램을 종료합니다.", MsgBoxStyle.Critical, "오류!")
             Me.Close()
+            Exit Sub
         End If
         ' Missing any of these files only limits MP3 and WMA tagging. ERRMP3 records this and the
         ' program keeps running.

@@ -30,7 +30,6 @@ Partial Public Class Fmain
             Button3.Text = "작업 시작"
             Frame2.Visible = False
             If SplitBar = True Then Timer2.Enabled = True
-            KUSE = False
             C4.Enabled = True
             Button5.Enabled = True
             Button4.Enabled = True
@@ -76,6 +75,7 @@ Partial Public Class Fmain
                     Button3.Text = "작업 시작"
                     If SplitBar = True Then Timer2.Enabled = True
                     Frame2.Visible = False
+                    KUSE = False
                     Exit Sub
                 End If
 

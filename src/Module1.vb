@@ -68,6 +68,7 @@ Module Module1
             sCapt = Replace(sCapt, "|", " ", 1)
             sCapt = Replace(sCapt, """", " ", 1)
             sCapt = Replace(sCapt, "?", " ", 1)
+            sCapt = Replace(sCapt, ":", " ", 1)
 
 
             If sCapt <> "" Then
@@ -176,7 +177,7 @@ ErrorHandler:   ' Error-handling routine.
     Sub writeFileBinaryData1(ByVal MyData() As Byte, ByVal filePath As String)
         Try
             Dim MyFileSize As Long = UBound(MyData)
-            Dim fs As New FileStream(filePath, FileMode.OpenOrCreate, FileAccess.Write)
+            Dim fs As New FileStream(filePath, FileMode.Create, FileAccess.Write)
             fs.Seek(0, SeekOrigin.Begin)
             If UBound(MyData) > 0 Then fs.Write(MyData, 0, MyFileSize + 1) Else fs.Write(MyData, 0, MyFileSize)
             fs.Close()
@@ -245,7 +246,7 @@ ErrorHandler:   ' Error-handling routine.
             If Fmain.C10.Checked = True Then
                 buffer = OpenURL3(Replace(mimagepath(mCnt), "http://img.gomtv.com/lyrics/clipimage/album", "http://img.mnet.com/clipimage/Album/480", 1))
                 If IsNothing(buffer) = True Then
-                    Exit Function
+                    ' No large image: the normal-size one below is tried.
                 Else
                     If IsPicture(buffer) = True Then
                         If Fmain.C8.Checked = False Then
@@ -261,6 +262,7 @@ ErrorHandler:   ' Error-handling routine.
                                 EncoPars.Param(0) = EncoPar
                                 re2.Save(GetAppPath() & Path.DirectorySeparatorChar & "AlbumTemp.jpg", Info, EncoPars)
                             End Using
+                            Img.Dispose()
 
 
                         End If
@@ -284,6 +286,7 @@ ErrorHandler:   ' Error-handling routine.
                             EncoPars.Param(0) = EncoPar
                             re2.Save(GetAppPath() & Path.DirectorySeparatorChar & "AlbumTemp.jpg", Info, EncoPars)
                         End Using
+                        Img.Dispose()
                     End If
                 End If
             End If
@@ -342,7 +345,7 @@ ErrorHandler:   ' Error-handling routine.
             If Fmain.C10.Checked = True Then
                 buffer = OpenURL3(Replace(mPath, "http://img.gomtv.com/lyrics/clipimage/artist", "http://img.mnet.com/clipimage/Artist/480", 1))
                 If IsNothing(buffer) = True Then
-                    Exit Function
+                    ' No large image: the normal-size one below is tried.
                 Else
 
                     If IsPicture(buffer) = True Then
@@ -359,6 +362,7 @@ ErrorHandler:   ' Error-handling routine.
                                 EncoPars.Param(0) = EncoPar
                                 re2.Save(GetAppPath() & Path.DirectorySeparatorChar & "ArtistTemp" & mCnt & ".jpg", Info, EncoPars)
                             End Using
+                            Img.Dispose()
                         End If
                         Exit Function
                     End If
@@ -380,6 +384,7 @@ ErrorHandler:   ' Error-handling routine.
                             EncoPars.Param(0) = EncoPar
                             re2.Save(GetAppPath() & Path.DirectorySeparatorChar & "ArtistTemp" & mCnt & ".jpg", Info, EncoPars)
                         End Using
+                        Img.Dispose()
                     End If
                 End If
             End If
@@ -408,6 +413,7 @@ ErrorHandler:   ' Error-handling routine.
         If img.Height > 0 Then
             IsPicture = True
         End If
+        If KT = False Then img.Dispose()
 EndOfIsPicture:
     End Function
     Function GetFileNoExtension(ByVal filename As String) As String
@@ -465,6 +471,7 @@ EndOfIsPicture:
             .UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 6.1; Trident/4.0; EmbeddedWB 14.52 from: http://www.bsalsa.com/ EmbeddedWB 14.52; SLCC2; .NET CLR 2.0.50727; .NET CLR 3.5.30729; .NET CLR 3.0.30729; Media Center PC 6.0; .NET CLR 1.1.4322; InfoPath.3; .NET4.0C; .NET4.0E)"
             .Headers.Add("Accept-Language", "ko-KR")
             .Headers.Add("Accept-Encoding", "gzip, deflate")
+            .AutomaticDecompression = System.Net.DecompressionMethods.GZip Or System.Net.DecompressionMethods.Deflate
             .Accept = "*/*"
 
             .KeepAlive = True
@@ -496,6 +503,7 @@ EndOfIsPicture:
             .Accept = "*/*"
             .Headers.Add("Accept-Language", "ko-KR")
             .Headers.Add("Accept-Encoding", "gzip, deflate")
+            .AutomaticDecompression = System.Net.DecompressionMethods.GZip Or System.Net.DecompressionMethods.Deflate
             .UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 6.1; Trident/4.0; SLCC2; .NET CLR 2.0.50727; .NET CLR 3.5.30729; .NET CLR 3.0.30729; Media Center PC 6.0; .NET CLR 1.1.4322; InfoPath.3; .NET4.0C; .NET4.0E)"
             .Headers.Add("Cache-Control", "no-cache")
             .KeepAlive = True
@@ -508,8 +516,8 @@ EndOfIsPicture:
         With Response
             If .StatusCode = System.Net.HttpStatusCode.OK Then
                 Dim br As BinaryReader = New BinaryReader(.GetResponseStream)
-                Dim tSize As Long = .ContentLength
-                vread = br.ReadBytes(tSize)
+                Dim ms As New MemoryStream
+                br.BaseStream.CopyTo(ms) : vread = ms.ToArray()
                 .Close()
             End If
         End With
@@ -524,6 +532,7 @@ EndOfIsPicture:
             .Accept = "*/*"
             .Headers.Add("Accept-Language", "ko-KR")
             .Headers.Add("Accept-Encoding", "gzip, deflate")
+            .AutomaticDecompression = System.Net.DecompressionMethods.GZip Or System.Net.DecompressionMethods.Deflate
             .UserAgent = "Mozilla/4.0 (compatible; MSIE 7.0; Windows NT 6.1; Trident/4.0; SLCC2; .NET CLR 2.0.50727; .NET CLR 3.5.30729; .NET CLR 3.0.30729; Media Center PC 6.0; .NET CLR 1.1.4322; InfoPath.3; .NET4.0C; .NET4.0E)"
             .Headers.Add("Cache-Control", "no-cache")
             .KeepAlive = True
@@ -536,8 +545,8 @@ EndOfIsPicture:
         With Response2
             If .StatusCode = System.Net.HttpStatusCode.OK Then
                 Dim br As BinaryReader = New BinaryReader(.GetResponseStream)
-                Dim tSize As Long = .ContentLength
-                vread = br.ReadBytes(tSize)
+                Dim ms As New MemoryStream
+                br.BaseStream.CopyTo(ms) : vread = ms.ToArray()
                 .Close()
             End If
         End With

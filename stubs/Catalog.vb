@@ -2,13 +2,15 @@
 ' (TagBearHelper): reads the catalog file that stands in for the online tag and lyrics services'
 ' data. One item a line, fields separated by tabs:
 ' file key (MD5 of the audio, or -), title, album, artist, track, genre, release date (YYYY.MM.DD),
-' album id, artist photo ids (comma-separated, or -), lyrics (lines separated by |).
+' album id, artist photo ids (comma-separated, or -), lyrics (lines separated by |), and where the
+' image service has no 480 x 480 images of the album and its artists, a last field -.
 ' Lines starting with # are comments.
 Imports System.IO
 
 Public Class CatalogItem
     Public Key, Title, Album, Artist, TrackNum, Genre, SaleDate, AlbumId, Lyrics As String
     Public Photos() As String
+    Public Large As Boolean
 End Class
 
 Public Module Catalog
@@ -19,6 +21,7 @@ Public Module Catalog
             If Left(tLine, 1) = "#" Or UBound(f) < 9 Then Continue For
             Dim it As New CatalogItem With {.Key = f(0), .Title = f(1), .Album = f(2), .Artist = f(3), .TrackNum = f(4), .Genre = f(5), .SaleDate = f(6), .AlbumId = f(7), .Lyrics = Replace(f(9), "|", vbCrLf)}
             it.Photos = If(f(8) = "-", New String() {}, Split(f(8), ","))
+            it.Large = UBound(f) < 10 OrElse f(10) <> "-"
             items.Add(it)
         Next
         Return items

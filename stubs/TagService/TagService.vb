@@ -4,8 +4,8 @@
 '   newlyrics.gomtv.com/xml/xml_searchtag.php  the search, as CP949 text
 '   newlyrics.gomtv.com/music/albuminfo.php    the album page: release date and artist photos
 '   img.gomtv.com/lyrics/clipimage/album|artist/<id>.jpg      images, 200 x 200
-'   img.mnet.com/clipimage/Album|Artist/480/<id>.jpg         images, 480 x 480
-' Anything else answers 404.
+'   img.mnet.com/clipimage/Album|Artist/480/<id>.jpg         images, 480 x 480, where the catalog has them
+' Anything else answers 404. A request that accepts gzip gets its answer gzipped.
 ' Usage: TagService.exe <catalog file> <port>
 Imports System.IO
 Imports System.Net
@@ -34,9 +34,11 @@ Module TagService
                 Dim reader As New StreamReader(stream, Encoding.ASCII)
                 Dim request As String = reader.ReadLine()
                 Dim host As String = ""
+                Dim gzip As Boolean = False
                 Dim header As String = reader.ReadLine()
                 Do While header <> ""
                     If LCase(header).StartsWith("host:") Then host = Trim(Mid(header, 6))
+                    If LCase(header).StartsWith("accept-encoding:") And InStr(LCase(header), "gzip") > 0 Then gzip = True
                     header = reader.ReadLine()
                 Loop
                 ' Through a proxy the request names the whole address: GET http://host/path HTTP/1.1
@@ -47,8 +49,16 @@ Module TagService
                     target = Mid(target, Len(host) + 1)
                 End If
                 Dim body() As Byte = Answer(LCase(host), target)
+                gzip = gzip And body IsNot Nothing
+                If gzip Then
+                    Dim packed As New MemoryStream()
+                    Using z As New Compression.GZipStream(packed, Compression.CompressionMode.Compress)
+                        z.Write(body, 0, body.Length)
+                    End Using
+                    body = packed.ToArray()
+                End If
                 Dim head As String = If(body Is Nothing, "HTTP/1.1 404 Not Found", "HTTP/1.1 200 OK") & vbCrLf &
-                    "Content-Type: " & If(target.EndsWith(".jpg"), "image/jpeg", "text/html; charset=euc-kr") & vbCrLf &
+                    "Content-Type: " & If(target.EndsWith(".jpg"), "image/jpeg", "text/html; charset=euc-kr") & vbCrLf & If(gzip, "Content-Encoding: gzip" & vbCrLf, "") &
                     "Content-Length: " & If(body Is Nothing, 0, body.Length) & vbCrLf & "Connection: close" & vbCrLf & vbCrLf
                 stream.Write(Encoding.ASCII.GetBytes(head), 0, head.Length)
                 If body IsNot Nothing Then stream.Write(body, 0, body.Length)
@@ -74,9 +84,9 @@ Module TagService
             Next
             Return CP949.GetBytes(page.Append("</body></html>").ToString())
         ElseIf (host = "img.gomtv.com" And path.StartsWith("/lyrics/clipimage/album/")) Or (host = "img.mnet.com" And path.StartsWith("/clipimage/Album/480/")) Then
-            If Items.Exists(Function(it) it.AlbumId = id) Then Return Picture(id, If(host = "img.mnet.com", 480, 200))
+            If Items.Exists(Function(it) it.AlbumId = id And (host <> "img.mnet.com" Or it.Large)) Then Return Picture(id, If(host = "img.mnet.com", 480, 200))
         ElseIf (host = "img.gomtv.com" And path.StartsWith("/lyrics/clipimage/artist/")) Or (host = "img.mnet.com" And path.StartsWith("/clipimage/Artist/480/")) Then
-            If Items.Exists(Function(it) Array.IndexOf(it.Photos, id) >= 0) Then Return Picture(id, If(host = "img.mnet.com", 480, 200))
+            If Items.Exists(Function(it) Array.IndexOf(it.Photos, id) >= 0 And (host <> "img.mnet.com" Or it.Large)) Then Return Picture(id, If(host = "img.mnet.com", 480, 200))
         End If
         Return Nothing
     End Function

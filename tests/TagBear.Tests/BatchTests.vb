@@ -155,6 +155,33 @@ Public Class BatchTests
     End Sub
 
     <Fact>
+    Public Sub CancelWhileAFileIsSearchedStillEndsItsPickDialogAndThenTheRun()
+        Dim first As String = Mp3(Dir, "a.mp3", 2), second As String = OneMatch("b.flac")
+        Tag(first, "봄날", "하늘소리", "")
+        Dim released As Boolean
+        OnUI(Sub()
+                 F.CB1.SelectedIndex = 0
+                 F.M1.Items.AddRange({first, second})
+                 ' The helper's run for the MP3 lets the tick press cancel before the pick dialog shows.
+                 Meanwhile(Function()
+                               If F.Frame1.Visible Then
+                                   F.Button6.PerformClick()
+                                   F.Button8.PerformClick()
+                                   released = CBool(GetField("OKSign"))
+                                   If Not released Then Raise(F.Button2, "OnClick", EventArgs.Empty)
+                                   Return True
+                               End If
+                               If CStr(GetField("EXTN")) = "0" And F.Button3.Text = "작업 취소" Then F.Button3.PerformClick()
+                               Return False
+                           End Function)
+                 F.Button3.PerformClick()
+                 Assert.Equal({"(스킵) " & first, second}, Status())
+                 Assert.False(CBool(GetField("KUSE")))
+             End Sub)
+        Assert.True(released)
+    End Sub
+
+    <Fact>
     Public Sub ManualSearchInsideTheRunAppliesOrCloses()
         Dim applied As String = TwoMatches("a.flac"), closed As String = TwoMatches("b.flac")
         Dim searched As String = Nothing

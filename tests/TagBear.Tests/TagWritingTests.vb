@@ -36,16 +36,23 @@ Public Class TagWritingTests
 
     <Fact>
     Public Sub AlbumArtComesInHighResolutionOrAtTheFixedSize()
-        Dim dir As String = NewDir(), large As String = Flac(dir, "a.flac"), fixedSize As String = Flac(dir, "b.flac")
+        Dim dir As String = NewDir(), large As String = Flac(dir, "a.flac"), fixedSize As String = Flac(dir, "b.flac"), noLarge As String = Flac(dir, "c.flac")
         OnUI(Sub()
                  F.CArtistImage.Checked = False
-                 GetAlbum5("Night Train")
+                 GetAlbum5("바람의 길")
                  F.C10.Checked = True
+                 GetAlbum(noLarge, 1)
+                 GetAlbum5("Night Train")
+                 ' What an earlier, larger download left behind.
+                 IO.File.WriteAllBytes(Path.Combine(AppDir, "AlbumTemp.jpg"), New Byte(499999) {})
                  GetAlbum(large, 1)
                  F.C8.Checked = True : F.T2.Text = "120" : F.T3.Text = "90" : F.T1.Value = 50
                  GetAlbum(fixedSize, 1)
              End Sub)
         Assert.Equal(New Drawing.Size(480, 480), CoverSize(large, TagLib.PictureType.FrontCover))
+        Dim cover() As Byte = Read(large).Tag.Pictures(0).Data.Data
+        Assert.Equal({CByte(&HFF), CByte(&HD9)}, cover.Skip(cover.Length - 2))
+        Assert.Equal(New Drawing.Size(200, 200), CoverSize(noLarge, TagLib.PictureType.FrontCover))
         Assert.Equal(New Drawing.Size(120, 90), CoverSize(fixedSize, TagLib.PictureType.FrontCover))
     End Sub
 
@@ -94,13 +101,19 @@ Public Class TagWritingTests
 
     <Fact>
     Public Sub TaggedFileIsRenamedByThePattern()
-        Dim dir As String = NewDir(), file As String = Flac(dir, "a.flac")
+        Dim dir As String = NewDir(), file As String = Flac(dir, "a.flac"), own As String = Flac(NewDir(), "b.flac")
+        Tag(own, "Act 1: Dawn", "X", "")
         OnUI(Sub()
                  GetAlbum5("하늘소리 봄날")
                  F.C4.Checked = True
                  F.TextBox1.Text = "[#트랙번호] [가수명] - [곡명] ([연도], [장르], [원본이름])"
                  GetAlbum(file, 1)
+                 ' With C12 a file is renamed by its own tags; a colon can't stand in a name on Windows.
+                 F.C12.Checked = True
+                 F.TextBox1.Text = "[가수명] - [곡명]"
+                 RNAME(own)
              End Sub)
         Assert.Equal({"01 하늘소리 - 봄날의 노래 (2009, 발라드, a).flac"}, Directory.GetFiles(dir).Select(AddressOf Path.GetFileName))
+        Assert.Equal({"X - Act 1  Dawn.flac"}, Directory.GetFiles(Path.GetDirectoryName(own)).Select(AddressOf Path.GetFileName))
     End Sub
 End Class
