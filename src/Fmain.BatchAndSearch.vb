@@ -23,7 +23,7 @@ Partial Public Class Fmain
             OKSign = True
             EXITCODE = True '작업 취소한다면
             If tCount > 0 Then
-                Label12.Text = CStr(tCount) + "개의 파일에 태그를 입력하였습니다." + Chr(13) + Chr(10) + "태그 입력이 완료된 파일들을 목록에서 제거하시겠습니까?"
+                Label12.Text = CStr(tCount) + "개의 파일에 태그를 입력하였습니다." + vbCrLf + "태그 입력이 완료된 파일들을 목록에서 제거하시겠습니까?"
                 Panel4.Visible = True
             End If
             Label1.Text = "작업이 취소되었습니다."
@@ -129,7 +129,7 @@ Partial Public Class Fmain
                             For t = 1 To mnum
                                 M2.Items.Add(martist(t) + " - " + mtitle(t) + " [앨범:" + mAlbum(t) + "][트랙:" + mTrackNum(t) + "][장르:" + mgen(t) + "][연도:" + msaledate(t) + "]")
                             Next
-                            Label2.Text = CStr(mnum) + "개의 태그가 검색되었습니다." + Chr(13) + Chr(10) + GetFileName(M1.Items(g)) + " 파일에 맞는 태그를 선택해주세요."
+                            Label2.Text = CStr(mnum) + "개의 태그가 검색되었습니다." + vbCrLf + GetFileName(M1.Items(g)) + " 파일에 맞는 태그를 선택해주세요."
                             ' Snum restarts at 45 to match the 45-second message.
                             Snum = 45
                             mdir = M1.Items(g)
@@ -167,7 +167,7 @@ Partial Public Class Fmain
                                     Next
                                 End If
                                 M2.SelectedIndex = 0
-                                Label2.Text = "1개의 태그가 검색되었습니다." + Chr(13) + Chr(10) + GetFileName(M1.Items(g)) + " 파일에 아래의 태그를 입력하시겠습니까?"
+                                Label2.Text = "1개의 태그가 검색되었습니다." + vbCrLf + GetFileName(M1.Items(g)) + " 파일에 아래의 태그를 입력하시겠습니까?"
                                 Snum = 45
                                 mdir = M1.Items(g)
                                 M3.Visible = False
@@ -217,7 +217,7 @@ Partial Public Class Fmain
             ' remove.
             M3.SelectionMode = SelectionMode.MultiExtended
             If tCount > 0 Then
-                Label12.Text = CStr(tCount) + "개의 파일에 태그를 입력하였습니다." + Chr(13) + Chr(10) + "태그 입력이 완료된 파일들을 목록에서 제거하시겠습니까?"
+                Label12.Text = CStr(tCount) + "개의 파일에 태그를 입력하였습니다." + vbCrLf + "태그 입력이 완료된 파일들을 목록에서 제거하시겠습니까?"
                 Panel4.Visible = True
             End If
             ToolTip2.Active = True
@@ -285,7 +285,7 @@ Partial Public Class Fmain
             ' form, then restored.
             If Me.TopMost = True Then n = True
             Me.TopMost = False
-            s = InputBox("불러올 파일 확장자를 입력하세요." + Chr(13) + Chr(10) + Chr(13) + Chr(10) + "※ 불러올 확장자가 2가지 이상일 경우에는" + Chr(13) + Chr(10) + "쉼표로 구분합니다." + Chr(13) + Chr(10) + "예) MP3 또는 WMA 확장자를 가진 파일만을 불러오려면" + Chr(13) + Chr(10) + "아래의 박스에 ""MP3,WMA""를 입력합니다." + Chr(13) + Chr(10) + Chr(13) + Chr(10) + "※ 지원하는 모든 파일을 불러오려면 아래의 박스에" + Chr(13) + Chr(10) + """ALL""을 입력하세요." + Chr(13) + Chr(10) + Chr(13) + Chr(10) + "지원하는 파일 확장자 - MP3, WMA, OGG, APE, FLAC," + Chr(13) + Chr(10) + "M4A, MP2, MP4, AAC, ASF, WV, WAV, AIF, MPC.", "불러올 파일 확장자를 입력하세요.", ExTS)
+            s = InputBox("불러올 파일 확장자를 입력하세요." + vbCrLf + vbCrLf + "※ 불러올 확장자가 2가지 이상일 경우에는" + vbCrLf + "쉼표로 구분합니다." + vbCrLf + "예) MP3 또는 WMA 확장자를 가진 파일만을 불러오려면" + vbCrLf + "아래의 박스에 ""MP3,WMA""를 입력합니다." + vbCrLf + vbCrLf + "※ 지원하는 모든 파일을 불러오려면 아래의 박스에" + vbCrLf + """ALL""을 입력하세요." + vbCrLf + vbCrLf + "지원하는 파일 확장자 - MP3, WMA, OGG, APE, FLAC," + vbCrLf + "M4A, MP2, MP4, AAC, ASF, WV, WAV, AIF, MPC.", "불러올 파일 확장자를 입력하세요.", ExTS)
             ' An empty answer, as from Cancel, keeps the current extension list.
             If s <> "" Then ExTS = s
             If n = True Then Me.TopMost = True

@@ -247,8 +247,7 @@ Partial Public Class Fmain
     End Sub
 
     Private Sub TextBox2_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles TextBox2.KeyDown
-        ' Key code 13 is Enter, which runs the same search as Button7.
-        If e.KeyCode = 13 Then Button7_Click(Nothing, Nothing)
+        If e.KeyCode = Keys.Enter Then Button7_Click(Nothing, Nothing)
     End Sub
 
     Private Sub TextBox2_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox2.TextChanged
