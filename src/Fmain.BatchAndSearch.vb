@@ -67,7 +67,7 @@ Partial Public Class Fmain
             C12.Enabled = False
             ToolTip2.Active = False
             Application.DoEvents()
-            Dim t, g As Long, n As Boolean, f As Boolean, h As Boolean, s, so As String
+            Dim t, g As Long, n As Boolean, s, so As String
             For g = 0 To M1.Items.Count - 1
                 ' Cancel is only checked between files, so the file in progress finishes first.
                 If EXITCODE = True Then
@@ -402,7 +402,7 @@ Partial Public Class Fmain
     Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
         Dim s As String, t As Integer
         s = mdir
-        Dim so As String = s, n As Boolean
+        Dim so As String = s
         For t = 0 To 10000
             If My.Computer.FileSystem.FileExists(GetFilePath(s, True) + "\" + GetFileNoExtension(GetFileName(s)) + CStr(t) + GetFileExtension(s, True)) = False Then
                 so = GetFileNoExtension(GetFileName(s)) + CStr(t) + GetFileExtension(s, True)

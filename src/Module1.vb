@@ -430,7 +430,7 @@ EndOfIsPicture:
         Dim oBytes() As Byte
         Dim oBuffer As Integer = Convert.ToInt32(oStream.Length)
         ReDim oBytes(oBuffer)
-        Dim oRead As Integer = oStream.Read(oBytes, 0, oBuffer)
+        oStream.Read(oBytes, 0, oBuffer)
         oStream.Close()
         Return oBytes
     End Function
@@ -452,9 +452,7 @@ EndOfIsPicture:
         Response = Request.GetResponse()
         With Response
             If .StatusCode = System.Net.HttpStatusCode.OK Then
-                Dim dataStream As Stream = .GetResponseStream()
-                Dim sr As StreamReader = Nothing
-                sr = New StreamReader(dataStream, System.Text.Encoding.GetEncoding(949))
+                Dim sr As New StreamReader(.GetResponseStream(), System.Text.Encoding.GetEncoding(949))
                 vread = sr.ReadToEnd()
                 sr.Close()
                 .Close()
@@ -464,7 +462,6 @@ EndOfIsPicture:
     End Function
     Private Function OpenURL4(ByVal URL As String) As String
         Dim vread As String
-        Request = Nothing
         Request = System.Net.WebRequest.Create(URL)
         With Request
             .Headers.Clear()
@@ -484,9 +481,7 @@ EndOfIsPicture:
         Response = Request.GetResponse()
         With Response
             If .StatusCode = System.Net.HttpStatusCode.OK Then
-                Dim dataStream As Stream = .GetResponseStream()
-                Dim sr As StreamReader = Nothing
-                sr = New StreamReader(dataStream, System.Text.Encoding.GetEncoding(949))
+                Dim sr As New StreamReader(.GetResponseStream(), System.Text.Encoding.GetEncoding(949))
                 vread = sr.ReadToEnd()
                 sr.Close()
                 .Close()
@@ -515,9 +510,8 @@ EndOfIsPicture:
         Response = Request.GetResponse()
         With Response
             If .StatusCode = System.Net.HttpStatusCode.OK Then
-                Dim br As BinaryReader = New BinaryReader(.GetResponseStream)
                 Dim ms As New MemoryStream
-                br.BaseStream.CopyTo(ms) : vread = ms.ToArray()
+                .GetResponseStream().CopyTo(ms) : vread = ms.ToArray()
                 .Close()
             End If
         End With
@@ -544,9 +538,8 @@ EndOfIsPicture:
         Response2 = Request2.GetResponse()
         With Response2
             If .StatusCode = System.Net.HttpStatusCode.OK Then
-                Dim br As BinaryReader = New BinaryReader(.GetResponseStream)
                 Dim ms As New MemoryStream
-                br.BaseStream.CopyTo(ms) : vread = ms.ToArray()
+                .GetResponseStream().CopyTo(ms) : vread = ms.ToArray()
                 .Close()
             End If
         End With
@@ -561,7 +554,6 @@ EndOfIsPicture:
         Dim tOurl3 As String
         Dim tmp As String
         Dim mmfilename As String
-        Dim mCount As Integer
         Dim tstr As String
         If GetFileExtension(filename, True) = ".mp3" Or GetFileExtension(filename, True) = ".wma" Then
             If My.Computer.FileSystem.FileExists(GetAppPath() & "\TagBear_Input.ini") = True Then Kill(GetAppPath() & "\TagBear_Input.ini")
